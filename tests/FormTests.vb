@@ -82,6 +82,25 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub TheTickAtTheNextAnnounceLaunchesTheAnnouncerOnce()
+        Using f As New Form1()
+            f.Show()
+            Member(f, "ComboBox1").Text = "1 minute"
+            Dim nextengage As FieldInfo = GetType(Form1).GetField("nextengage", Flags)
+            Dim tick As MethodInfo = GetType(Timer).GetMethod("OnTick", Flags)
+            nextengage.SetValue(f, Now)
+            Dim before As Date = Now
+            tick.Invoke(Member(f, "Timer1"), {EventArgs.Empty})
+            Dim moved As Date = nextengage.GetValue(f)
+            Assert.InRange(moved, before.AddMinutes(1), Now.AddMinutes(1))
+
+            ' A second tick in the same minute no longer matches, so nothing moves or launches.
+            tick.Invoke(Member(f, "Timer1"), {EventArgs.Empty})
+            Assert.Equal(moved, nextengage.GetValue(f))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExitClosesTheWindow()
         Dim f As New Form1()
         f.Show()

@@ -19,6 +19,7 @@ Public Class Form1
     ''' <summary>
     ''' Receives the handles and ids from CreateProcess. They are never read afterwards.
     ''' </summary>
+    <StructLayout(LayoutKind.Sequential)> _
     Public Class ProcessInfo
         Public hProcess As Integer
         Public hThread As Integer
