@@ -55,7 +55,6 @@ int CreateProcess(const char *imageName, const char *cmdLine, void *processAttri
         argv[2] = NULL;
     if (access(path, R_OK) != 0 || posix_spawnp(&pid, "mono", NULL, NULL, argv, environ) != 0)
         return 0;
-    pi->hProcess = pid;
     pi->ProcessID = pid;
     printf("coredll: started %s (pid %d)\n", imageName, (int)pid);
     fflush(stdout);
