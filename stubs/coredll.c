@@ -1,10 +1,11 @@
 /* Stand-in for coredll.dll, the Pocket PC's system library, which can't be had here.
- * Only the two members that the programs call. A device path (leading \) is mapped onto the
- * folder that DEVICE_ROOT names, backslashes turned into slashes. Each call says on standard
- * output what it played or started. Built by .ci/run into libcoredll.so. */
+ * Only the three members that the programs call. A device path (leading \) is mapped onto the
+ * folder that DEVICE_ROOT names, backslashes turned into slashes. It says on standard output
+ * each clip that it played and each image that it started. Built by .ci/run into libcoredll.so. */
 #include <spawn.h>
 #include <stdio.h>
 #include <stdlib.h>
+#include <sys/pidfd.h>
 #include <unistd.h>
 
 extern char **environ;
@@ -54,8 +55,16 @@ int CreateProcess(const char *imageName, const char *cmdLine, void *processAttri
         argv[2] = NULL;
     if (access(path, R_OK) != 0 || posix_spawnp(&pid, "mono", NULL, NULL, argv, environ) != 0)
         return 0;
+    /* The two handles are pidfds, which CloseHandle closes. */
+    pi->hProcess = pidfd_open(pid, 0);
+    pi->hThread = pidfd_open(pid, 0);
     pi->ProcessID = pid;
     printf("coredll: started %s (pid %d)\n", imageName, (int)pid);
     fflush(stdout);
     return 1;
+}
+
+int CloseHandle(int hObject)
+{
+    return close(hObject) == 0;
 }

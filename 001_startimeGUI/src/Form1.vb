@@ -14,10 +14,13 @@ Public Class Form1
     <DllImport("coredll.dll", EntryPoint:="CreateProcess")> _
     Protected Shared Function CreateProcess(ByVal imageName As String, ByVal cmdLine As String, ByVal lpProcessAttributes As IntPtr, ByVal lpThreadAttributes As IntPtr, ByVal boolInheritHandles As Int32, ByVal dwCreationFlags As Int32, ByVal lpEnvironment As IntPtr, ByVal lpCurrentDir As IntPtr, ByVal si As Byte(), ByVal pi As ProcessInfo) As Int32
     End Function
+    <DllImport("coredll.dll", EntryPoint:="CloseHandle")> _
+    Protected Shared Function CloseHandle(ByVal hObject As Integer) As Int32
+    End Function
     Private nextengage As Date
     Private ora As String
     ''' <summary>
-    ''' Receives the handles and ids from CreateProcess. They are never read afterwards.
+    ''' Receives the handles and ids from CreateProcess. The two handles are closed after each launch.
     ''' </summary>
     <StructLayout(LayoutKind.Sequential)> _
     Public Class ProcessInfo
@@ -53,6 +56,8 @@ Public Class Form1
                 Dim si(128) As Byte
                 Dim pi As New ProcessInfo
                 CreateProcess("\Storage Card\Program Files\StarTime\startime.exe", "", IntPtr.Zero, IntPtr.Zero, 0, 0, IntPtr.Zero, IntPtr.Zero, si, pi)
+                CloseHandle(pi.hProcess)
+                CloseHandle(pi.hThread)
             End If
         End If
         If ComboBox1.Text = "10 minutes" Then
@@ -62,6 +67,8 @@ Public Class Form1
                 Dim si(128) As Byte
                 Dim pi As New ProcessInfo
                 CreateProcess("\Storage Card\Program Files\StarTime\startime.exe", "", IntPtr.Zero, IntPtr.Zero, 0, 0, IntPtr.Zero, IntPtr.Zero, si, pi)
+                CloseHandle(pi.hProcess)
+                CloseHandle(pi.hThread)
             End If
         End If
         If ComboBox1.Text = "15 minutes" Then
@@ -71,6 +78,8 @@ Public Class Form1
                 Dim si(128) As Byte
                 Dim pi As New ProcessInfo
                 CreateProcess("\Storage Card\Program Files\StarTime\startime.exe", "", IntPtr.Zero, IntPtr.Zero, 0, 0, IntPtr.Zero, IntPtr.Zero, si, pi)
+                CloseHandle(pi.hProcess)
+                CloseHandle(pi.hThread)
             End If
         End If
         If ComboBox1.Text = "30 minutes" Then
@@ -80,6 +89,8 @@ Public Class Form1
                 Dim si(128) As Byte
                 Dim pi As New ProcessInfo
                 CreateProcess("\Storage Card\Program Files\StarTime\startime.exe", "", IntPtr.Zero, IntPtr.Zero, 0, 0, IntPtr.Zero, IntPtr.Zero, si, pi)
+                CloseHandle(pi.hProcess)
+                CloseHandle(pi.hThread)
             End If
         End If
         If ComboBox1.Text = "1 hour" Then
@@ -89,6 +100,8 @@ Public Class Form1
                 Dim si(128) As Byte
                 Dim pi As New ProcessInfo
                 CreateProcess("\Storage Card\Program Files\StarTime\startime.exe", "", IntPtr.Zero, IntPtr.Zero, 0, 0, IntPtr.Zero, IntPtr.Zero, si, pi)
+                CloseHandle(pi.hProcess)
+                CloseHandle(pi.hThread)
             End If
         End If
         If ComboBox1.Text = "full hour" Then
@@ -102,6 +115,8 @@ Public Class Form1
                     Dim si(128) As Byte
                     Dim pi As New ProcessInfo
                     CreateProcess("\Storage Card\Program Files\StarTime\startime.exe", "", IntPtr.Zero, IntPtr.Zero, 0, 0, IntPtr.Zero, IntPtr.Zero, si, pi)
+                    CloseHandle(pi.hProcess)
+                    CloseHandle(pi.hThread)
                 End If
             End If
         End If
