@@ -109,8 +109,9 @@ Public Class Form1
             ' zero.
             If Now.Minute = "0" Or Now.Minute = "00" Then
                 ' ora remembers the hour already announced, so the sixty ticks of minute zero
-                ' launch only once.
-                If Now.Hour <> ora Then
+                ' launch only once. The hour is compared as text, so while ora is unset no hour,
+                ' midnight included, matches it.
+                If CStr(Now.Hour) <> ora Then
                     ora = Now.Hour
                     Dim si(128) As Byte
                     Dim pi As New ProcessInfo
