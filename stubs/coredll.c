@@ -64,7 +64,8 @@ int CreateProcess(const char *imageName, const char *cmdLine, void *processAttri
     return 1;
 }
 
+/* 0 is no handle, as on the device: a failed CreateProcess leaves it in pi. */
 int CloseHandle(int hObject)
 {
-    return close(hObject) == 0;
+    return hObject != 0 && close(hObject) == 0;
 }
